@@ -33,10 +33,11 @@ Public Class Form1
             If NonNumericFlag Then
 
                 ' A second operator while one is pending queues Enter, which works out the first
-                ' expression.
+                ' expression; the second operator is kept out of the box so that it isn't part of it.
                 If e.KeyCode = Keys.Add Or e.KeyCode = Keys.Shift Or e.KeyCode = Keys.Subtract Or e.KeyCode = Keys.Multiply Or e.KeyCode = Keys.Divide Then
 
                     NonNumericFlag = False
+                    e.SuppressKeyPress = True
                     My.Computer.Keyboard.SendKeys("{ENTER}")
                 End If
             Else
