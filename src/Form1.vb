@@ -34,7 +34,7 @@ Public Class Form1
 
                 ' A second operator while one is pending queues Enter, which works out the first
                 ' expression; the second operator is kept out of the box so that it isn't part of it.
-                If e.KeyCode = Keys.Add Or e.KeyCode = Keys.Shift Or e.KeyCode = Keys.Subtract Or e.KeyCode = Keys.Multiply Or e.KeyCode = Keys.Divide Then
+                If e.KeyCode = Keys.Add Or e.KeyCode = Keys.ShiftKey Or e.KeyCode = Keys.Subtract Or e.KeyCode = Keys.Multiply Or e.KeyCode = Keys.Divide Then
 
                     NonNumericFlag = False
                     e.SuppressKeyPress = True
@@ -42,7 +42,7 @@ Public Class Form1
                 End If
             Else
 
-                If e.KeyCode = Keys.Add Or e.KeyCode = Keys.Shift Or e.KeyCode = Keys.Subtract Or e.KeyCode = Keys.Multiply Or e.KeyCode = Keys.Divide Then
+                If e.KeyCode = Keys.Add Or e.KeyCode = Keys.ShiftKey Or e.KeyCode = Keys.Subtract Or e.KeyCode = Keys.Multiply Or e.KeyCode = Keys.Divide Then
 
                     NonNumericFlag = True
                 End If
@@ -50,5 +50,7 @@ Public Class Form1
         End If
 
         TextBox1.Text = TextBoxInfo
+        ' Setting the text puts the caret at the start; after a result, typing goes on at the end.
+        If e.KeyCode = Keys.Enter Or e.KeyCode = Keys.M Or e.KeyCode = Keys.I Then TextBox1.SelectionStart = TextBox1.TextLength
     End Sub
 End Class

@@ -13,7 +13,7 @@ Module MathFunction
 
     Public Sub Calculate()
 
-        ' A failed conversion skips to the next statement, so sum keeps its earlier value.
+        ' A failed conversion skips to the next statement, and Err then tells that no sum was worked out.
         On Error Resume Next
 
         ' The first operator found in this order wins. Only the first two pieces of the split are
@@ -24,9 +24,11 @@ Module MathFunction
 
             sum = CDbl(parts(0).Trim()) + CDbl(parts(1).Trim())
             calculateMath = True
-        ElseIf expression.Contains("-") Then
+        ElseIf expression.LastIndexOf("-"c) > 0 Then
 
-            parts = expression.Split("-"c)
+            ' A minus sign at the start belongs to the first number.
+            parts = expression.Substring(1).Split("-"c)
+            parts(0) = expression.Substring(0, 1) & parts(0)
 
             sum = CDbl(parts(0).Trim()) - CDbl(parts(1).Trim())
             calculateMath = True
@@ -45,19 +47,26 @@ Module MathFunction
         Else
             calculateMath = False
         End If
+        If Err.Number <> 0 Then calculateMath = False
 
-        ' With no operator, calculatedSum keeps its previous value, and the form shows that.
+        ' With no operator or a number that doesn't convert, the expression stays as it is.
         If calculateMath = True Then
             calculatedSum = sum.ToString()
+        Else
+            calculatedSum = expression
         End If
     End Sub
 
     Public Sub MetricConversion()
-        ' Example: 2 inches becomes 2 * 25.4 = 50.8 mm.
+        ' Example: 2 inches becomes 2 * 25.4 = 50.8 mm. Text that isn't a number stays as it is.
+        On Error Resume Next
+        calculatedSum = expression
         calculatedSum = CStr(CDbl(expression) * 25.4)
     End Sub
 
     Public Sub InchConversion()
+        On Error Resume Next
+        calculatedSum = expression
         calculatedSum = CStr(CDbl(expression) / 25.4)
     End Sub
 

@@ -27,21 +27,29 @@ Public Class Form1Tests
     <InlineData("7 - 10", "-3")>
     <InlineData("4*2.5", "10")>
     <InlineData("9/4", "2.25")>
+    <InlineData("-5*2", "-10")>
     Public Sub EnterWorksOutTheExpression(expression As String, result As String)
         Press(expression, Keys.Enter)
         Assert.Equal(result, form.TextBox1.Text)
+        Assert.Equal(result.Length, form.TextBox1.SelectionStart)
     End Sub
 
     <Fact>
     Public Sub MTurnsInchesIntoMillimetres()
         Press("2", Keys.M)
         Assert.Equal("50.8", form.TextBox1.Text)
+
+        Press("2+3", Keys.M)
+        Assert.Equal("2+3", form.TextBox1.Text)
     End Sub
 
     <Fact>
     Public Sub ITurnsMillimetresIntoInches()
         Press("254", Keys.I)
         Assert.Equal("10", form.TextBox1.Text)
+
+        Press("", Keys.I)
+        Assert.Equal("", form.TextBox1.Text)
     End Sub
 
     ' The Enter that the second operator queues reaches the box only through a running message
@@ -56,16 +64,20 @@ Public Class Form1Tests
         Assert.True(Press("2+3", Keys.Multiply).SuppressKeyPress)
         Assert.False(MathFunction.NonNumericFlag)
         Assert.Equal("2+3", form.TextBox1.Text)
+
+        ' On the main keyboard, + and * are typed with Shift.
+        Press("2", Keys.ShiftKey)
+        Assert.True(MathFunction.NonNumericFlag)
     End Sub
 
     <Fact>
-    Public Sub EnterWithoutAnOperatorOrWithABadNumberShowsThePreviousResult()
+    Public Sub EnterWithoutAnOperatorOrWithABadNumberKeepsTheText()
         Press("2+3", Keys.Enter)
         Press("12", Keys.Enter)
-        Assert.Equal("5", form.TextBox1.Text)
+        Assert.Equal("12", form.TextBox1.Text)
 
-        Press("x+1", Keys.Enter)
-        Assert.Equal("5", form.TextBox1.Text)
+        Press("2+", Keys.Enter)
+        Assert.Equal("2+", form.TextBox1.Text)
     End Sub
 
     <Fact>
